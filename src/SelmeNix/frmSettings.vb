@@ -65,8 +65,8 @@ Public Class frmSettings
             BTsettings.SendingPause = nudSendingPause.Value
             BTsettings.ReceiveFromMyDevOnly = chkReceiveFromMyDevOnly.Checked
             BTsettings.SendIncludeSubFolders = chkIncludeSubFolders.Checked
-            ' Reached only if every assignment succeeded. On error the dialog stays open.
-            Me.Close()
+            ' Reached only if every assignment succeeded; closes the dialog with OK. On error it stays open.
+            Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
             ErrorLogger("frmSettings_btnOK_Click", Err)
         End Try

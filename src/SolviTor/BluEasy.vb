@@ -176,8 +176,7 @@ Public Class BluEasy
     End Sub
 
     Private Sub mnuBeamer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBeamer.Click
-        Dim bmr As New Beamer
-        bmr.Show()
+        Beam()
     End Sub
 
     Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
@@ -292,11 +291,11 @@ Public Class BluEasy
     Private Sub mnuDownloadFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDownloadFolder.Click
         Select Case MsgBox("Change download folder?", MsgBoxStyle.ApplicationModal Or MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Download folder")
             Case MsgBoxResult.Yes
-                Dim slctfldr As New SelectFolder
+                Dim slctfldr As New frmSettings
                 slctfldr.ShowDialog()
                 Select Case slctfldr.DialogResult
                     Case DialogResult.OK
-                        BTsettings.ReReadValues()
+                        BTsettings.ReReadSettingsValues()
                         mnuDownloadFolder.Text = System.IO.Path.GetFileName(BTsettings.InboxFolderPath)
                 End Select
         End Select
