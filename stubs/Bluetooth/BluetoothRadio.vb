@@ -1,7 +1,6 @@
 ' Stand-in for the library's radio and client: this device in the air of Air.vb.
 Namespace Bluetooth.Net.Bluetooth
     Public Enum RadioMode
-        PowerOff
         Connectable
         Discoverable
     End Enum
