@@ -112,6 +112,10 @@ Public Class JobTests
     <Fact> Public Sub RefreshParsesFileList()
         Open()
         File.WriteAllText(InboxFile("ReadList.txt"), "a b.txt;12;/srv/a b.txt" & vbCrLf & "c.bin;3456;/srv/sub/c.bin" & vbCrLf)
+        Using locked As New FileStream(InboxFile("ReadList.txt"), FileMode.Open, FileAccess.Read, FileShare.None)
+            form.mnuCmdRefreshFileList.PerformClick()
+        End Using
+        Assert.Empty(form.lvwFileList.Items)
         form.mnuCmdRefreshFileList.PerformClick()
         Dim rows As String() = form.lvwFileList.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))).ToArray()
         Assert.Equal({"a b.txt|12|/srv/a b.txt", "c.bin|3456|/srv/sub/c.bin"}, rows)

@@ -35,12 +35,14 @@ Public Class SettingsStoreTests
         written.SendingPause = 700
         written.ReceiveFromMyDevOnly = False
         written.SendIncludeSubFolders = True
+        written.SendingType = clsBT.eSendingType.MultiFile
         Assert.Equal("MasterPC", Stored("Master device name"))
 
         Dim read As New clsBT
         Assert.Equal("/data/in|/data/out|700|False|True", Saved(read))
         Assert.Equal("00AABBCCDDEE", read.MasterDevAddress)
         Assert.Equal("MasterPC", read.MasterDevName)
+        Assert.Equal(clsBT.eSendingType.MultiFile, read.SendingType)
     End Sub
 
     <Fact> Public Sub DefaultsStayInMemoryUntilReRead()
@@ -50,12 +52,14 @@ Public Class SettingsStoreTests
         Dim settings As New clsBT
         settings.SetDefaultSettingsValues()
         Assert.Equal(myDocuments, settings.InboxFolderPath)
-        Assert.Equal(500, settings.SendingPause)
+        Assert.Equal(100, settings.SendingPause)
         Assert.Equal("MasterPC", settings.MasterDevName)
         Assert.Equal(250, Stored("SendingPause"))
 
         Store("Master device name", "OtherPC")
+        Store("Sending type", 1)
         settings.ReReadSettingsValues()
+        Assert.Equal(clsBT.eSendingType.MultiFile, settings.SendingType)
         Assert.Equal("/data/in", settings.InboxFolderPath)
         Assert.Equal(250, settings.SendingPause)
         Assert.Equal("OtherPC", settings.MasterDevName)

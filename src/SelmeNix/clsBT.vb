@@ -84,11 +84,7 @@ Namespace SelmeNix
 #End Region
 
 #Region "Sending type"
-        ''' <summary>
-        ''' This field has no initializer, unlike the others. It starts as SingleFile, the enum's
-        ''' zero value, until the property is set.
-        ''' </summary>
-        Private m_SendingType As eSendingType
+        Private m_SendingType As eSendingType = fReadSendingType()
         Public Property SendingType() As eSendingType
             Get
                 Return m_SendingType
@@ -161,6 +157,8 @@ Namespace SelmeNix
             Catch ex As Exception
                 'Do nothing and use default values
                 Return My.Computer.FileSystem.SpecialDirectories.MyDocuments 'Default path
+            Finally
+                If reg IsNot Nothing Then reg.Close()
             End Try
         End Function
 
@@ -175,6 +173,7 @@ Namespace SelmeNix
 
             'Write value
             SubKey.SetValue("InboxFolderPath", path)
+            SubKey.Close()
         End Sub
 #End Region
 
@@ -193,6 +192,8 @@ Namespace SelmeNix
             Catch
                 'Do nothing and use default values
                 Return My.Computer.FileSystem.SpecialDirectories.MyDocuments
+            Finally
+                If reg IsNot Nothing Then reg.Close()
             End Try
         End Function
 
@@ -202,6 +203,7 @@ Namespace SelmeNix
 
             'Write value
             SubKey.SetValue("OutboxFolderPath", path)
+            SubKey.Close()
         End Sub
 #End Region
 
@@ -221,6 +223,8 @@ Namespace SelmeNix
             Catch
                 'Do nothing and use default values
                 Return "*not set yet*"
+            Finally
+                If reg IsNot Nothing Then reg.Close()
             End Try
         End Function
 
@@ -230,6 +234,7 @@ Namespace SelmeNix
 
             'Write value
             SubKey.SetValue("Master device name", path)
+            SubKey.Close()
         End Sub
 #End Region
 
@@ -249,6 +254,8 @@ Namespace SelmeNix
             Catch
                 'Do nothing and use default values
                 Return ""
+            Finally
+                If reg IsNot Nothing Then reg.Close()
             End Try
         End Function
 
@@ -258,6 +265,7 @@ Namespace SelmeNix
 
             'Write value
             SubKey.SetValue("Master device address", path)
+            SubKey.Close()
         End Sub
 #End Region
 
@@ -270,6 +278,8 @@ Namespace SelmeNix
             Catch
                 'Do nothing and use default values
                 Return eSendingType.SingleFile
+            Finally
+                If reg IsNot Nothing Then reg.Close()
             End Try
         End Function
 
@@ -279,6 +289,7 @@ Namespace SelmeNix
 
             'Write value
             SubKey.SetValue("Sending type", type)
+            SubKey.Close()
         End Sub
 #End Region
 
@@ -299,6 +310,8 @@ Namespace SelmeNix
             Catch
                 'Do nothing and use default values
                 Return 100 'Default value
+            Finally
+                If reg IsNot Nothing Then reg.Close()
             End Try
         End Function
 
@@ -308,6 +321,7 @@ Namespace SelmeNix
 
             'Write value
             SubKey.SetValue("SendingPause", period)
+            SubKey.Close()
         End Sub
 #End Region
 
@@ -328,6 +342,8 @@ Namespace SelmeNix
             Catch
                 'Do nothing and use default values
                 Return True 'Default value
+            Finally
+                If reg IsNot Nothing Then reg.Close()
             End Try
         End Function
 
@@ -337,6 +353,7 @@ Namespace SelmeNix
 
             'Write value
             SubKey.SetValue("ReceiveFromMyDevOnly", CInt(receive))
+            SubKey.Close()
         End Sub
 #End Region
 
@@ -355,6 +372,8 @@ Namespace SelmeNix
             Catch
                 'Do nothing and use default values
                 Return False 'Default value
+            Finally
+                If reg IsNot Nothing Then reg.Close()
             End Try
         End Function
 
@@ -364,6 +383,7 @@ Namespace SelmeNix
 
             'Write value
             SubKey.SetValue("SendIncludeSubFolders", CInt(include))
+            SubKey.Close()
         End Sub
 #End Region
 #End Region
@@ -380,14 +400,14 @@ Namespace SelmeNix
             'Reset settings values
             m_InboxFolderPath = My.Computer.FileSystem.SpecialDirectories.MyDocuments
             m_OutboxFolderPath = My.Computer.FileSystem.SpecialDirectories.MyDocuments
-            m_SendingPause = 500
+            m_SendingPause = 100
             m_ReceiveFromMyDevOnly = True
             m_SendIncludeSubFolders = False
         End Sub
 
         ''' <summary>
-        ''' Overwrites every cached field except the sending type with the stored value, or with
-        ''' each reader's default where the value is missing or unreadable.
+        ''' Overwrites every cached field with the stored value, or with each reader's default
+        ''' where the value is missing or unreadable.
         ''' </summary>
         Public Sub ReReadSettingsValues()
             ''Read again setings values
@@ -395,6 +415,7 @@ Namespace SelmeNix
             m_OutboxFolderPath = fReadOutboxFolderPath()
             m_MasterDevName = fReadMasterDevName()
             m_MasterDevAddress = fReadMasterDevAddress()
+            m_SendingType = fReadSendingType()
             m_SendingPause = fReadSendingPause()
             m_ReceiveFromMyDevOnly = fReadReceiveFromMyDevOnly()
             m_SendIncludeSubFolders = fReadSendIncludeSubFolders()

@@ -41,6 +41,7 @@ Public Class frmSettings
             Me.lblInboxFolder.Text = System.IO.Path.GetFileName(newFolder.SelectedPath)
             Me.ToolTip1.SetToolTip(Me.lblInboxFolder, newFolder.SelectedPath)
         End If
+        newFolder.Dispose()
     End Sub
 
     Private Sub btnOutboxFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOutboxFolder.Click
@@ -54,6 +55,7 @@ Public Class frmSettings
             Me.lblOutboxFolder.Text = System.IO.Path.GetFileName(newFolder.SelectedPath)
             Me.ToolTip1.SetToolTip(Me.lblOutboxFolder, newFolder.SelectedPath)
         End If
+        newFolder.Dispose()
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click

@@ -256,7 +256,7 @@ Public Class BluEasy
         Catch ex As Exception
 
         Finally
-            fs.Close()
+            If fs IsNot Nothing Then fs.Close()
         End Try
 
         lvwFileList.EndUpdate()
