@@ -36,7 +36,7 @@ Public Class BluEasy
             Try
                 Dim listenerContext As ObexListenerContext = btListener.GetContext()
                 Dim listenerRequest As ObexListenerRequest = listenerContext.Request
-                Dim strfilename As String = System.IO.Path.GetFileName(listenerRequest.RawUrl2.TrimStart("/"c))
+                Dim strfilename As String = System.IO.Path.GetFileName(listenerRequest.RawUrl.TrimStart("/"c))
                 If strfilename.Length > 0 AndAlso strfilename <> "." AndAlso strfilename <> ".." Then
                     listenerRequest.WriteFile(BTsettings.InboxFolderPath & "\" & strfilename)
                     UpdateStatusBar("Received file:" & strfilename)

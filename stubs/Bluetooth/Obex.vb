@@ -57,10 +57,10 @@ Namespace Bluetooth.Net
 
     Public Class ObexListenerRequest
         Private ReadOnly m_body As Byte()
-        Public ReadOnly RawUrl2 As String
+        Public ReadOnly RawUrl As String
 
         Friend Sub New(ByVal rawUrl As String, ByVal body As Byte())
-            RawUrl2 = rawUrl
+            Me.RawUrl = rawUrl
             m_body = body
         End Sub
 

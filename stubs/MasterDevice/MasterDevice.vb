@@ -18,7 +18,7 @@ Module MasterDevice
         Console.WriteLine("Serving " & folder & " to " & handheld)
         Do
             Dim request As ObexListenerRequest = listener.GetContext().Request
-            Dim name As String = Path.GetFileName(request.RawUrl2.TrimStart("/"c))
+            Dim name As String = Path.GetFileName(request.RawUrl.TrimStart("/"c))
             If name <> "PPC_cmd.txt" Then
                 request.WriteFile(Path.Combine(folder, name))
                 Console.WriteLine("Stored " & name)
