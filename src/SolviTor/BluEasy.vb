@@ -41,7 +41,7 @@ Public Class BluEasy
                     listenerRequest.WriteFile(BTsettings.InboxFolderPath & "\" & strfilename)
                     UpdateStatusBar("Received file:" & strfilename)
                 End If
-            Catch ex2 As Exception
+            Catch ex As Exception
 
             End Try
         End While
@@ -112,26 +112,26 @@ Public Class BluEasy
 
     Private Sub mnuCmdReadFileList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCmdReadFileList.Click
         lvwFileList.Items.Clear()
-        If System.IO.File.Exists(BTsettings.InboxFolderPath & "\" & "ReadList.txt") Then System.IO.File.Delete((BTsettings.InboxFolderPath & "\" & "ReadList.txt"))
+        If System.IO.File.Exists(BTsettings.InboxFolderPath & "\" & "ReadList.txt") Then System.IO.File.Delete(BTsettings.InboxFolderPath & "\" & "ReadList.txt")
         BeamFile("PPC:ReadFileList")
     End Sub
 
     Private Sub mnuCmdDownloadFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCmdDownloadFile.Click
-        Dim retVal As String
-        Dim bool As Boolean
+        Dim strCheckedFiles As String
+        Dim boolFileChecked As Boolean
         Dim i As Int16
         Try
 
-            retVal = ""
-            bool = False
+            strCheckedFiles = ""
+            boolFileChecked = False
             For i = 0 To lvwFileList.Items.Count - 1
                 If lvwFileList.Items(i).Checked Then
-                    retVal = retVal & lvwFileList.Items(i).SubItems(2).Text & vbNewLine
-                    bool = True
+                    strCheckedFiles = strCheckedFiles & lvwFileList.Items(i).SubItems(2).Text & vbNewLine
+                    boolFileChecked = True
                 End If
             Next i
-            If bool Then
-                BeamFile("PPC:Download-" & vbNewLine & retVal)
+            If boolFileChecked Then
+                BeamFile("PPC:Download-" & vbNewLine & strCheckedFiles)
                 ReadFileList()
             End If
         Catch ex As Exception
@@ -165,12 +165,12 @@ Public Class BluEasy
     Private Sub mnuServerAddress_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuServerAddress.Click
         Select Case MsgBox("Do you want to search for a new server?", MsgBoxStyle.ApplicationModal Or MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Change server")
             Case MsgBoxResult.Yes
-                Dim Ibtddev As New SelectBluetoothDeviceDialog
-                Select Case Ibtddev.ShowDialog()
+                Dim btDeviceDialog As New SelectBluetoothDeviceDialog
+                Select Case btDeviceDialog.ShowDialog()
                     Case DialogResult.OK
-                        BTsettings.MasterDevName = Ibtddev.SelectedDevice.DeviceName
-                        BTsettings.MasterDevAddress = Ibtddev.SelectedDevice.DeviceAddress.ToString
-                        mnuServerAddress.Text = Ibtddev.SelectedDevice.DeviceName.ToString
+                        BTsettings.MasterDevName = btDeviceDialog.SelectedDevice.DeviceName
+                        BTsettings.MasterDevAddress = btDeviceDialog.SelectedDevice.DeviceAddress.ToString
+                        mnuServerAddress.Text = btDeviceDialog.SelectedDevice.DeviceName
                 End Select
         End Select
     End Sub
