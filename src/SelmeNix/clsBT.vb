@@ -228,12 +228,12 @@ Namespace SelmeNix
             End Try
         End Function
 
-        Private Sub WritteMasterDevName(ByVal path As String)
+        Private Sub WritteMasterDevName(ByVal name As String)
             'Create/open subkey
             Dim SubKey As RegistryKey = Registry.LocalMachine.CreateSubKey(strSETTINGS_KEY)
 
             'Write value
-            SubKey.SetValue("Master device name", path)
+            SubKey.SetValue("Master device name", name)
             SubKey.Close()
         End Sub
 #End Region
@@ -259,12 +259,12 @@ Namespace SelmeNix
             End Try
         End Function
 
-        Private Sub WritteMasterDevAddress(ByVal path As String)
+        Private Sub WritteMasterDevAddress(ByVal address As String)
             'Create/open subkey
             Dim SubKey As RegistryKey = Registry.LocalMachine.CreateSubKey(strSETTINGS_KEY)
 
             'Write value
-            SubKey.SetValue("Master device address", path)
+            SubKey.SetValue("Master device address", address)
             SubKey.Close()
         End Sub
 #End Region
